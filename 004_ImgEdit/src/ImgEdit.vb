@@ -278,6 +278,23 @@ Partial Public Class ImgEdit
 
     End Sub
 
+    Private Sub ctrlImgEdit_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+
+        If Not Me.Dragging Then Exit Sub
+
+        ' erase the last frame and end the drag
+        Dim g As Graphics = Me.CreateGraphics
+        Me.DrawSelectionFrame(g)
+        g.Dispose()
+        Me.Dragging = False
+        Me.Capture = False
+
+        Me.NormalizePoints(start, ends)
+        Selection_Rectangle = New Rectangle(start.X, start.Y, ends.X - start.X + 1, ends.Y - start.Y + 1)
+        HasSelection = True
+
+    End Sub
+
     Private Sub frame_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles frame.Move
         RepaintCroppedPicture()
     End Sub
@@ -843,6 +860,19 @@ Partial Public Class ImgEdit
         ControlPaint.DrawReversibleFrame(r, Color.White, FrameStyle.Dashed)
     End Sub
 
+    Private Sub GetImageAndScreenPoints(ByVal pt As Point, ByRef imagePoint As Point, ByRef screenPoint As Point)
+        ' the image pixel under pt, clamped to the image, and where it stands on the screen
+        Dim r As Rectangle = Me.ClientRectangle
+        Dim w As Integer = CSng(DisplayedBitmap.Width * Zoom)
+        Dim h As Integer = CSng(DisplayedBitmap.Height * Zoom)
+        Dim X As Integer = CType(IIf(r.Width < w, AutoScrollPosition.X, (r.Width - w) / 2), Integer)
+        Dim Y As Integer = CType(IIf(r.Height < h, AutoScrollPosition.Y, (r.Height - h) / 2), Integer)
+
+        imagePoint.X = Math.Min(Math.Max(CInt(Math.Floor((pt.X - X) / Zoom)), 0), DisplayedBitmap.Width - 1)
+        imagePoint.Y = Math.Min(Math.Max(CInt(Math.Floor((pt.Y - Y) / Zoom)), 0), DisplayedBitmap.Height - 1)
+        screenPoint = Me.PointToScreen(New Point(X + CInt(imagePoint.X * Zoom), Y + CInt(imagePoint.Y * Zoom)))
+    End Sub
+
     Private Sub NormalizePoints(ByRef pt1 As Point, ByRef pt2 As Point)
         Dim temp As Point = pt1
         Dim temp1 As Point = pt2
@@ -1115,8 +1145,8 @@ Partial Public Class ImgEdit
         Dim x As Integer = 0
         Dim y As Integer = 0
 
-        y = Tmp - CorStart
-        x = BottomY - TopY
+        y = Tmp - CorStart + 1
+        x = BottomY - TopY + 1
         Dim NewImage As New Bitmap(y, x)
         OriginalImage.SetResolution(DisplayedBitmap.HorizontalResolution, DisplayedBitmap.VerticalResolution)
         Dim graphic As Graphics = Graphics.FromImage(NewImage)
