@@ -153,7 +153,7 @@ Public Class frmMain
     End Sub
 
     Private Sub tsbtnFitWidth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnFitWidth.Click
-        ImgEdit1.FitTo(ImgEdit.ImgEdit.ImageFit.Width, True)
+        ImgEdit1.FitTo(ImgEdit.ImgEdit.ImageFit.FitToWidth, True)
     End Sub
 
     Private Sub tsbtnPageDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnPageDown.Click
@@ -341,7 +341,7 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuFitToWidth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFitToWidth.Click
-        ImgEdit1.FitTo(ImgEdit.ImgEdit.ImageFit.Width, True)
+        ImgEdit1.FitTo(ImgEdit.ImgEdit.ImageFit.FitToWidth, True)
     End Sub
 
     Private Sub mnuRotateLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRotateLeft.Click

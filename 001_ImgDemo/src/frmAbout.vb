@@ -1,0 +1,14 @@
+''' <summary>
+''' The about box: the program's name, version and what it does.
+''' </summary>
+Public Class frmAbout
+
+    Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        lblVersion.Text = "Version " & My.Application.Info.Version.ToString()
+    End Sub
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.Close()
+    End Sub
+
+End Class
