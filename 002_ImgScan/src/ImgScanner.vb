@@ -278,11 +278,13 @@ Public Class ImgScanner
     Private Function NextFileName() As String
         If IS_Multipage Then Return Output_Directory & Output_Multipage_Filename
         Dim Extension As String = {".bmp", ".tif", ".jpg"}(OutputFormat)
-        Dim Number As Integer = 1
-        While File.Exists(Output_Directory & "IMG" & Number.ToString("00000") & Extension)
+        Dim Number As Integer = 0
+        Dim FileName As String
+        Do
             Number += 1
-        End While
-        Return Output_Directory & "IMG" & Number.ToString("00000") & Extension
+            FileName = Output_Directory & "IMG" & Number.ToString("00000") & Extension
+        Loop While File.Exists(FileName)
+        Return FileName
     End Function
 
     ''' <summary>

@@ -348,10 +348,12 @@ Namespace BitmapFilters
         ''' between the squares when bGrid is set.
         ''' </summary>
         Public Function Pixelate(ByVal b As Bitmap, ByVal pixel As Short, ByVal bGrid As Boolean) As Boolean
-            Return Displace(b, Function(x, y) New PointF(x - x Mod pixel, y - y Mod pixel), False) AndAlso (Not bGrid OrElse DrawGrid(b, pixel))
+            Displace(b, Function(x, y) New PointF(x - x Mod pixel, y - y Mod pixel), False)
+            If bGrid Then DrawGrid(b, pixel)
+            Return True
         End Function
 
-        Private Shared Function DrawGrid(ByVal b As Bitmap, ByVal Size As Integer) As Boolean
+        Private Shared Sub DrawGrid(ByVal b As Bitmap, ByVal Size As Integer)
             Using g As Graphics = Graphics.FromImage(b)
                 For X As Integer = 0 To b.Width - 1 Step Size
                     g.DrawLine(Pens.Black, X, 0, X, b.Height - 1)
@@ -360,8 +362,7 @@ Namespace BitmapFilters
                     g.DrawLine(Pens.Black, 0, Y, b.Width - 1, Y)
                 Next
             End Using
-            Return True
-        End Function
+        End Sub
 
 #End Region
 
