@@ -76,6 +76,9 @@ Public Class clsImgManager
         Public biYPelsPerMeter As Int32
         Public biClrUsed As Int32
         Public biClrImportant As Int32
+        ' The two-entry colour table of a 1 bit per pixel DIB follows the header: black, then white.
+        Public biColorBlack As Int32
+        Public biColorWhite As Int32
     End Structure
 
     Private Structure GDI32BITMAP
@@ -293,6 +296,7 @@ Public Class clsImgManager
             bmImagem.Dispose()
             bmImagem = Nothing
         End If
+        Return [Enum].IsDefined(GetType(OutputFormatEnum), CurrentFormat)
 
     End Function
 
@@ -334,6 +338,12 @@ Public Class clsImgManager
             xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 6)
         End If
 
+        ' The TIFF encoder has no JPEG scheme, and a JPG choice is converted to 1 bit per pixel
+        ' like the CCITT ones, so it is written with CCITT4.
+        If Compression = CompressionEnum.JPG Then
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 4)
+        End If
+
         Dim ImagemPaginadaActual As Image
         Dim Resultado As Integer = -1
         For Pagina = 0 To N_Pages - 1
@@ -367,6 +377,8 @@ Public Class clsImgManager
             Else
                 xParameters.Param(1) = New EncoderParameter(xEncoder, 23)
                 ImagemPaginadaActual.SaveAdd(ImgActual, xParameters)
+                ImgActual.Dispose()
+                ImgActual = Nothing
             End If
             ' Clearing the entry makes the next save of the same page fall back to the source
             ' frame unless a new override is stored.
@@ -425,6 +437,12 @@ Public Class clsImgManager
             xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 6)
         End If
 
+        ' The TIFF encoder has no JPEG scheme, and a JPG choice is converted to 1 bit per pixel
+        ' like the CCITT ones, so it is written with CCITT4.
+        If Compression = CompressionEnum.JPG Then
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 4)
+        End If
+
         Dim SingleTifImage As Image
         If Not Compression = CompressionEnum.LZW And Not Compression = CompressionEnum.None Then
             If Not TifImage.PixelFormat = Imaging.PixelFormat.Format1bppIndexed Then
@@ -439,6 +457,7 @@ Public Class clsImgManager
         End If
 
         SingleTifImage.Save(Filename, xCodecinfo, xParameters)
+        SingleTifImage.Dispose()
     End Function
 
     '''<summary>
@@ -562,13 +581,15 @@ Public Class clsImgManager
         ' DIB with one bit per pixel.
         ' You need to declare a BITMAPINFOHEADER 
         ' structure for it using GDI32BITMAPINFOHEADER
-        bmpInfoHdr.biSize = Marshal.SizeOf(bmpInfoHdr)
+        ' biSize counts the header alone, without the two colour table entries.
+        bmpInfoHdr.biSize = Marshal.SizeOf(bmpInfoHdr) - 8
         bmpInfoHdr.biWidth = bmp.bmWidth
         bmpInfoHdr.biHeight = bmp.bmHeight
         bmpInfoHdr.biPlanes = bmp.bmPlanes
         ' bmPlanes is 1 for a GDI bitmap, so this requests 1 bit per pixel.
         bmpInfoHdr.biBitCount = bmp.bmPlanes
         bmpInfoHdr.biCompression = BI_RGB
+        bmpInfoHdr.biColorWhite = &HFFFFFF
 
         ' Call CreateDIBSection to create a GDI32 DIB:
         hGDI32DIBPtr = New IntPtr(CreateDIBSection(hGDI32MemDCPtr.ToInt32, bmpInfoHdr, 0, hTmpDataBuf, 0, 0))
