@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Runtime.Serialization
 Imports ImgDemo
 Imports Xunit
 
@@ -35,6 +36,39 @@ Public Class ImgDemoTests
         For Each Dialog As Form In Dialogs
             Dialog.Close()
         Next
+    End Sub
+
+    <Fact>
+    Public Sub Open_ShowsThePickedFileAndKeepsTheShownOneOnCancel()
+        Dim Main As frmMain = CType(FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(Main, Nothing)
+        Dim Edit As ImgEdit.ImgEdit = CreateImgEdit()
+        Dim Shown As String = Path.Combine(NewFolder(), "shown.png")
+        Drawn(17, 9, Color.Blue).Save(Shown, Imaging.ImageFormat.Png)
+        SetMember(Main, "ImgEdit1", Edit)
+        SetMember(Main, "OpenFileDialog1", New OpenFileDialog With {.FileName = TestData("pages3.tif")})
+        SetMember(Main, "Thumbnails1", New ImgThumbnail.Thumbnails)
+        Dim Accept As Boolean
+        Dim Answer As New Timer With {.Interval = 300}
+        AddHandler Answer.Tick, Sub()
+                                    For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If Accept Then CType(Open.AcceptButton, Button).PerformClick() Else Open.Close()
+                                    Next
+                                End Sub
+        Answer.Start()
+        For Each Handler As String In {"tsbtnOpen_Click", "mnuOpen_Click"}
+            Edit.FileName = Shown
+            Edit.Display()
+            Accept = False
+            Invoke(Main, Handler, Main, EventArgs.Empty)
+            Assert.Equal(Shown, Edit.FileName)
+            Assert.Equal(New Size(17, 9), Manager.clsImgManager.DisplayedBitmap.Size)
+            Accept = True
+            Invoke(Main, Handler, Main, EventArgs.Empty)
+            Assert.Equal(3, Edit.Number_Pages)
+        Next
+        Answer.Stop()
+        Edit.Close()
     End Sub
 
     <Fact>

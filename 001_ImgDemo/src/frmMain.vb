@@ -97,7 +97,7 @@ Public Class frmMain
     End Sub
 
     Private Sub tsbtnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnOpen.Click
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         ImgEdit1.FileName = OpenFileDialog1.FileName
         ImgEdit1.Display()
         ImgEdit1.FitTo(ImgEdit.ImgEdit.ImageFit.BestFit, True)
@@ -294,9 +294,9 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
-        ' Same sequence as the Open toolbar button: set the file name, display, best fit, then
+        ' Same sequence as the Open toolbar button: on OK set the file name, display, best fit, then
         ' show thumbnails.
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         ImgEdit1.FileName = OpenFileDialog1.FileName
         ImgEdit1.Display()
         ImgEdit1.FitTo(ImgEdit.ImgEdit.ImageFit.BestFit, True)
