@@ -232,14 +232,15 @@ Public Class ImgEditTests
         Dim Mixed As Color = Pixel(22, 20)
         Assert.True(Mixed.B = 255 AndAlso Mixed.R > 0 AndAlso Mixed.R < 255)
 
-        ' the waves shift rows and columns; anti-alias mixes the colours at the border
+        ' the waves shift rows and columns; the time warp pulls the outer strip in toward the
+        ' centre, and its anti-alias mixes the colours at the border
         Show(Quarters())
         Edit.Filter_Water(False)
         Assert.Equal(Color.Blue.ToArgb(), Pixel(10, 32).ToArgb())
-        Show(Quarters())
+        Show(Drawn(41, 41, Color.White, New Rectangle(30, 0, 11, 41), Color.Blue))
         Edit.Filter_TimeWrap(True)
-        Assert.Equal(Color.Blue.ToArgb(), Pixel(40, 0).ToArgb())
-        Assert.Contains(Enumerable.Range(0, 41).Select(Function(y) Pixel(10, y)), Function(c) c.R > 0 AndAlso c.R < 255)
+        Assert.Equal(Color.Blue.ToArgb(), Pixel(22, 20).ToArgb())
+        Assert.Contains(Enumerable.Range(0, 41).Select(Function(y) Pixel(22, y)), Function(c) c.R > 0 AndAlso c.R < 255)
 
         ' moire turns rings about the centre; jitter takes only colours that were there
         Show(Quarters())
@@ -306,11 +307,17 @@ Public Class ImgEditTests
 
     <Fact>
     Public Sub AutoCrop_CutsToTheContent()
-        Show(Drawn(100, 80, Color.White, New Rectangle(20, 15, 40, 30), Color.Black))
+        For Each Content As Rectangle In {New Rectangle(20, 15, 40, 30), New Rectangle(0, 0, 40, 30)}
+            Show(Drawn(100, 80, Color.White, Content, Color.Black))
+            Edit.AutoCropImage()
+            Assert.Equal(New Size(40, 30), clsImgManager.DisplayedBitmap.Size)
+            Assert.Equal(Color.Black.ToArgb(), Pixel(0, 0).ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), Pixel(39, 29).ToArgb())
+        Next
+        ' a blank page has nothing to cut to and stays as it is
+        Show(Drawn(100, 80, Color.White))
         Edit.AutoCropImage()
-        Assert.Equal(New Size(40, 30), clsImgManager.DisplayedBitmap.Size)
-        Assert.Equal(Color.Black.ToArgb(), Pixel(0, 0).ToArgb())
-        Assert.Equal(Color.Black.ToArgb(), Pixel(39, 29).ToArgb())
+        Assert.Equal(New Size(100, 80), clsImgManager.DisplayedBitmap.Size)
     End Sub
 
     Private Shared Function FirstDarkRow(ByVal X As Integer) As Integer
@@ -348,6 +355,10 @@ Public Class ImgEditTests
         Mouse("MouseMove", MouseButtons.None, 200, 150)
         Dim Magnified As Bitmap = CType(Glass.Controls("pic"), PictureBox).Image
         Assert.Equal(Color.Green.ToArgb(), Magnified.GetPixel(Magnified.Width \ 2, Magnified.Height \ 2).ToArgb())
+        ' the next move shows a new view and releases the one before
+        Mouse("MouseMove", MouseButtons.None, 210, 150)
+        Assert.NotSame(Magnified, CType(Glass.Controls("pic"), PictureBox).Image)
+        Assert.Throws(Of ArgumentException)(Function() Magnified.Width)
         Edit.CloseGlass()
         Assert.False(Edit.EnabledGlass)
         Assert.True(Glass.IsDisposed)
@@ -373,19 +384,19 @@ Public Class ImgEditTests
         Assert.Equal({A, B, C, B, C}, PageSizes(Document))
         Assert.Equal(5, Edit.Number_Pages)
 
-        Edit.InsertPage(Other, 2, 2, 1)
+        Edit.InsertPage(Other, 1, 2, 1)
         Edit.ImgEdit_Refresh()
-        Assert.Equal({A, C, B, C, B, C}, PageSizes(Document))
+        Assert.Equal({A, B, C, B, C, B, C}, PageSizes(Document))
 
         Edit.Page = 1
         Edit.DeletePage(Edit.Page)
         Edit.ImgEdit_Refresh()
-        Assert.Equal({A, B, C, B, C}, PageSizes(Document))
+        Assert.Equal({A, C, B, C, B, C}, PageSizes(Document))
 
         ' FreeImage's MovePage(target, source) puts the page at target in front of source.
         Edit.MovePage(2, 4)
         Edit.ImgEdit_Refresh()
-        Assert.Equal({A, B, C, C, B}, PageSizes(Document))
+        Assert.Equal({A, C, B, B, C, C}, PageSizes(Document))
 
         Dim Picture As String = Path.Combine(Folder, "picture.png")
         Drawn(5, 5, Color.Red).Save(Picture, Imaging.ImageFormat.Png)

@@ -337,6 +337,14 @@ Namespace BitmapFilters
         End Function
 
         ''' <summary>
+        ''' Stretches the middle out: each pixel comes from factor times the square root of its
+        ''' distance from the centre.
+        ''' </summary>
+        Public Function TimeWarp(ByVal b As Bitmap, ByVal factor As Byte, ByVal bSmoothing As Boolean) As Boolean
+            Return DisplacePolar(b, Function(r, a) New PointF(CSng(factor * Math.Sqrt(r)), CSng(a)), bSmoothing)
+        End Function
+
+        ''' <summary>
         ''' Rings about the centre: each pixel turns by fDegree times the sine of its distance.
         ''' </summary>
         Public Function MoireEffect(ByVal b As Bitmap, ByVal fDegree As Double) As Boolean

@@ -828,7 +828,10 @@ Partial Public Class ImgEdit
         Dim g As Graphics = Graphics.FromImage(bmp)
         g.InterpolationMode = InterpolationMode.HighQualityBicubic
         g.DrawImage(tmpBitmap, New Rectangle(0, 0, tmpImgWidth, tmpImgHeight), MouseX - 50 - Px + tempZoom, MouseY - 50 - Py + tempZoom, CInt(tmpImgWidth / frame.Zoom), CInt(tmpImgHeight / frame.Zoom), GraphicsUnit.Pixel)
+        g.Dispose()
+        Dim Previous As Image = frame.pic.Image
         frame.pic.Image = bmp
+        If Not Previous Is Nothing Then Previous.Dispose()
 
     End Sub
 
@@ -992,7 +995,7 @@ Partial Public Class ImgEdit
 
                 For Cx = StartPage To EndPage
                     PageHandle = FreeImage.LockPage(hTIFF_input, Cx)
-                    FreeImage.InsertPage(hTIFF_output, Begin_At, PageHandle)
+                    FreeImage.InsertPage(hTIFF_output, Begin_At + Cx - StartPage, PageHandle)
                     FreeImage.UnlockPage(hTIFF_input, PageHandle, False)
                 Next
 
@@ -1121,8 +1124,9 @@ Partial Public Class ImgEdit
         OriginalImage.SetResolution(DisplayedBitmap.HorizontalResolution, DisplayedBitmap.VerticalResolution)
         Dim CorData As BitmapData = OriginalImage.LockBits(New Rectangle(0, 0, OriginalImage.Width, OriginalImage.Height), ImageLockMode.ReadOnly, OriginalImage.PixelFormat) 'canal alfa só para processar a 32bppArgb
         Dim Tmp As Integer = Nothing
-        Dim CorStart As Integer = Nothing
-        Dim TopY As Integer = Nothing
+        ' -1 until the first dark pixel is found, as 0 is a real left or top bound.
+        Dim CorStart As Integer = -1
+        Dim TopY As Integer = -1
         Dim BottomY As Integer = Nothing
         Dim incY As Integer = Nothing
         Dim incX As Integer = Nothing
@@ -1131,24 +1135,29 @@ Partial Public Class ImgEdit
                 Dim cor As Integer = incY * CorData.Stride + incX * 4
                 Dim CorAtual As Color = Color.FromArgb(Marshal.ReadByte(CorData.Scan0, cor + 2), Marshal.ReadByte(CorData.Scan0, cor + 1), Marshal.ReadByte(CorData.Scan0, cor))
                 If CorAtual.R < 250 And CorAtual.G < 250 And CorAtual.B < 250 Then
-                    If CorStart <= 0 And CorStart < incX Then
+                    If CorStart < 0 And CorStart < incX Then
                         CorStart = incX
                     End If
                     If incX < CorStart Then CorStart = incX
-                    If TopY <= 0 And TopY < incY Then TopY = incY
+                    If TopY < 0 And TopY < incY Then TopY = incY
                     If Tmp <= OriginalImage.Width And Tmp < incX Then Tmp = incX
                     If BottomY <= OriginalImage.Height And BottomY < incY Then BottomY = incY
                 End If
             Next incX
         Next incY
         OriginalImage.UnlockBits(CorData)
+        ' A blank page has no content to crop to, so it stays as it is.
+        If CorStart < 0 Then
+            OriginalImage.Dispose()
+            Exit Sub
+        End If
         Dim x As Integer = 0
         Dim y As Integer = 0
 
         y = Tmp - CorStart + 1
         x = BottomY - TopY + 1
         Dim NewImage As New Bitmap(y, x)
-        OriginalImage.SetResolution(DisplayedBitmap.HorizontalResolution, DisplayedBitmap.VerticalResolution)
+        NewImage.SetResolution(DisplayedBitmap.HorizontalResolution, DisplayedBitmap.VerticalResolution)
         Dim graphic As Graphics = Graphics.FromImage(NewImage)
         graphic.DrawImage(OriginalImage, New Rectangle(0, 0, NewImage.Width, NewImage.Height), CorStart, TopY, NewImage.Width, NewImage.Height, GraphicsUnit.Pixel)
         OriginalImage.Dispose()
@@ -1761,7 +1770,7 @@ Partial Public Class ImgEdit
         End If
 
         Dim Imagem1 As Bitmap = Transform_1bpp_24bpp(DisplayedBitmap)
-        If Filters.Wave(Imagem1, 15.0, AntiAlias) = False Then
+        If Filters.TimeWarp(Imagem1, 15, AntiAlias) = False Then
             Exit Sub
         End If
 
