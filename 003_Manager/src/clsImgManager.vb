@@ -377,8 +377,8 @@ Public Class clsImgManager
             Else
                 xParameters.Param(1) = New EncoderParameter(xEncoder, 23)
                 ImagemPaginadaActual.SaveAdd(ImgActual, xParameters)
-                ImgActual.Dispose()
-                ImgActual = Nothing
+                ' A middle page is done with here; the last one is disposed after the flush below.
+                If Pagina < N_Pages - 1 Then ImgActual.Dispose()
             End If
             ' Clearing the entry makes the next save of the same page fall back to the source
             ' frame unless a new override is stored.
