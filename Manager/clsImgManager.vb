@@ -322,26 +322,25 @@ Public Class clsImgManager
         xParameters = New EncoderParameters(2)
 
         If Compression = CompressionEnum.CCITT4 Then
-            ' These are GDI+ EncoderValue codes: 4 CCITT4, 3 CCITT3, 2 LZW, 6 no compression.
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 4)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
         End If
 
         If Compression = CompressionEnum.CCITT3 Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 3)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT3)
         End If
 
         If Compression = CompressionEnum.LZW Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 2)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionLZW)
         End If
 
         If Compression = CompressionEnum.None Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 6)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionNone)
         End If
 
         ' The TIFF encoder has no JPEG scheme, and a JPG choice is converted to 1 bit per pixel
         ' like the CCITT ones, so it is written with CCITT4.
         If Compression = CompressionEnum.JPG Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 4)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
         End If
 
         Dim ImagemPaginadaActual As Image
@@ -367,15 +366,15 @@ Public Class clsImgManager
                 End If
             End If
 
-            ' The first page opens the file with MultiFrame (18). Later pages are appended with
-            ' FrameDimensionPage (23), and Flush (20) after the loop closes the file.
+            ' The first page opens the file with MultiFrame. Later pages are appended with
+            ' FrameDimensionPage, and Flush after the loop closes the file.
             ' ImagemPaginadaActual must stay alive until that flush.
             If Pagina = 0 Then
-                xParameters.Param(1) = New EncoderParameter(Imaging.Encoder.SaveFlag, 18)
-                ImagemPaginadaActual = CType(ImgActual, Image)
+                xParameters.Param(1) = New EncoderParameter(Imaging.Encoder.SaveFlag, EncoderValue.MultiFrame)
+                ImagemPaginadaActual = ImgActual
                 ImagemPaginadaActual.Save(Filename, xCodecinfo, xParameters)
             Else
-                xParameters.Param(1) = New EncoderParameter(xEncoder, 23)
+                xParameters.Param(1) = New EncoderParameter(xEncoder, EncoderValue.FrameDimensionPage)
                 ImagemPaginadaActual.SaveAdd(ImgActual, xParameters)
                 ' A middle page is done with here; the last one is disposed after the flush below.
                 If Pagina < N_Pages - 1 Then ImgActual.Dispose()
@@ -386,7 +385,7 @@ Public Class clsImgManager
 
             RaiseEvent SaveMultipageProgress(Pagina)
         Next
-        xParameters.Param(1) = New EncoderParameter(xEncoder, 20)
+        xParameters.Param(1) = New EncoderParameter(xEncoder, EncoderValue.Flush)
         ImagemPaginadaActual.SaveAdd(xParameters)
 
         'Disposes of useless objects
@@ -412,7 +411,6 @@ Public Class clsImgManager
     Private Function SaveSinglePageTiffFile(ByVal Filename As String, ByVal TifImage As Bitmap, ByVal Compression As CompressionEnum) As Boolean
         ' Unlike the multipage path, only one encoder parameter is needed here because there is no
         ' save flag.
-        Dim xEncoder As Imaging.Encoder = Encoder.SaveFlag
         Dim xParameters As Imaging.EncoderParameters
         Dim xCodecinfo As ImageCodecInfo = Nothing
         Dim myImageCodecInfo As ImageCodecInfo
@@ -422,25 +420,25 @@ Public Class clsImgManager
         xParameters = New EncoderParameters(1)
 
         If Compression = CompressionEnum.CCITT4 Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 4)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
         End If
 
         If Compression = CompressionEnum.CCITT3 Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 3)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT3)
         End If
 
         If Compression = CompressionEnum.LZW Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 2)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionLZW)
         End If
 
         If Compression = CompressionEnum.None Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 6)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionNone)
         End If
 
         ' The TIFF encoder has no JPEG scheme, and a JPG choice is converted to 1 bit per pixel
         ' like the CCITT ones, so it is written with CCITT4.
         If Compression = CompressionEnum.JPG Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, 4)
+            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
         End If
 
         Dim SingleTifImage As Image
@@ -524,7 +522,7 @@ Public Class clsImgManager
         Marshal.Copy(Buffer, 0, hMem, Buffer.Length)
 
         ' Obtain a FreeImage memory stream from the memory buffer:
-        hFIMemory = CType(FreeImage.OpenMemory(hMem, Buffer.Length), IntPtr)
+        hFIMemory = FreeImage.OpenMemory(hMem, Buffer.Length)
 
         ' Load the FIBITMAP from the FreeImage memory stream:
         hBitmap = CType(FreeImage.LoadFromMemory(FREE_IMAGE_FORMAT.FIF_TIFF, hFIMemory, 0), Int32)
@@ -563,7 +561,7 @@ Public Class clsImgManager
         hGDI32PreviousBitmapPtr = IntPtr.Zero
 
         'obtain a GDI bitmap handle for the input image
-        hGDI32InputBitmapPtr = CType(dotNetBitmap.GetHbitmap(), IntPtr)
+        hGDI32InputBitmapPtr = dotNetBitmap.GetHbitmap()
         ' Only the GDI handle is needed from here on, so the managed bitmap is released early to
         ' limit peak memory for large scans.
         dotNetBitmap.Dispose()
