@@ -177,8 +177,8 @@ Partial Public Class ImgEdit
 
             Dim p As Pen = New Pen(Color.FromArgb(0, 0, 0))
 
-            Pwidth = CSng(DisplayedBitmap.Width * Zoom)
-            Pheight = CSng(DisplayedBitmap.Height * Zoom)
+            Pwidth = CInt(DisplayedBitmap.Width * Zoom)
+            Pheight = CInt(DisplayedBitmap.Height * Zoom)
             Px = CType(IIf(rc.Width < Pwidth, AutoScrollPosition.X, (rc.Width - Pwidth) / 2), Integer)
             Py = CType(IIf(rc.Height < Pheight, AutoScrollPosition.Y, (rc.Height - Pheight) / 2), Integer)
             g.DrawRectangle(p, Px - 1, Py - 1, Pwidth + 1, Pheight + 1)
@@ -261,14 +261,14 @@ Partial Public Class ImgEdit
 
             Else
                 Dim r As Rectangle = Me.ClientRectangle
-                Dim w As Integer = CSng(DisplayedBitmap.Width * Zoom)
-                Dim h As Integer = CSng(DisplayedBitmap.Height * Zoom)
+                Dim w As Integer = CInt(DisplayedBitmap.Width * Zoom)
+                Dim h As Integer = CInt(DisplayedBitmap.Height * Zoom)
 
                 Dim X As Integer = CType(IIf(r.Width < w, AutoScrollPosition.X, (r.Width - w) / 2), Integer)
                 Dim Y As Integer = CType(IIf(r.Height < h, AutoScrollPosition.Y, (r.Height - h) / 2), Integer)
 
                 If e.X >= X AndAlso e.Y >= Y AndAlso e.X < X + w AndAlso e.Y < Y + h Then
-                    RaiseEvent MouseImagePosition(Me, New SelectionEventArgs(New Point(CSng((e.X - X) / Zoom), CSng((e.Y - Y) / Zoom))))
+                    RaiseEvent MouseImagePosition(Me, New SelectionEventArgs(New Point(CInt((e.X - X) / Zoom), CInt((e.Y - Y) / Zoom))))
                 Else
                     RaiseEvent MouseImagePosition(Me, New SelectionEventArgs(New Point(-1, -1)))
                 End If
@@ -300,8 +300,7 @@ Partial Public Class ImgEdit
     End Sub
 
     Private Sub frame_ZoomChanged(ByVal zoomValue As Double) Handles frame.ZoomChanged
-        tempZoom = 0
-        tempZoom = tempZoom + (zoomValue * 10)
+        tempZoom = zoomValue * 10
         If tempZoom = 10 Then tempZoom = 0
         RepaintCroppedPicture()
     End Sub
@@ -417,7 +416,7 @@ Partial Public Class ImgEdit
 
     Private Sub UpdateZoom()
         If Not (DisplayedBitmap Is Nothing) Then
-            Me.AutoScrollMinSize = New Size(CSng(DisplayedBitmap.Width * Zoom), CSng(DisplayedBitmap.Height * Zoom))
+            Me.AutoScrollMinSize = New Size(CInt(DisplayedBitmap.Width * Zoom), CInt(DisplayedBitmap.Height * Zoom))
             Me.Invalidate()
         End If
     End Sub
@@ -430,7 +429,7 @@ Partial Public Class ImgEdit
         If Not (DisplayedBitmap Is Nothing) Then
             Me.Width = DisplayedBitmap.Width
             Me.Height = DisplayedBitmap.Height
-            Me.AutoScrollMinSize = New System.Drawing.Size(CType(CType(DisplayedBitmap.Width * Zoom, Single), System.Int32), CType(CType(DisplayedBitmap.Height * Zoom, Single), System.Int32))
+            Me.AutoScrollMinSize = New System.Drawing.Size(CInt(DisplayedBitmap.Width * Zoom), CInt(DisplayedBitmap.Height * Zoom))
         End If
     End Sub
 
@@ -866,8 +865,8 @@ Partial Public Class ImgEdit
     Private Sub GetImageAndScreenPoints(ByVal pt As Point, ByRef imagePoint As Point, ByRef screenPoint As Point)
         ' the image pixel under pt, clamped to the image, and where it stands on the screen
         Dim r As Rectangle = Me.ClientRectangle
-        Dim w As Integer = CSng(DisplayedBitmap.Width * Zoom)
-        Dim h As Integer = CSng(DisplayedBitmap.Height * Zoom)
+        Dim w As Integer = CInt(DisplayedBitmap.Width * Zoom)
+        Dim h As Integer = CInt(DisplayedBitmap.Height * Zoom)
         Dim X As Integer = CType(IIf(r.Width < w, AutoScrollPosition.X, (r.Width - w) / 2), Integer)
         Dim Y As Integer = CType(IIf(r.Height < h, AutoScrollPosition.Y, (r.Height - h) / 2), Integer)
 
@@ -1086,7 +1085,7 @@ Partial Public Class ImgEdit
                 Imagem1 = CType(DisplayedBitmap.Clone, Bitmap)
             End If
 
-            thumb = New Bitmap(Imagem1, CType(CSng(0.2F * Imagem1.Width), Integer), CType(CSng(0.2F * Imagem1.Height), Integer))
+            thumb = New Bitmap(Imagem1, CInt(0.2F * Imagem1.Width), CInt(0.2F * Imagem1.Height))
             sd = New Deskew(thumb)
             angle = sd.GetSkewAngle()
 
@@ -1123,7 +1122,7 @@ Partial Public Class ImgEdit
         Dim OriginalImage As New Bitmap(DisplayedBitmap)
         OriginalImage.SetResolution(DisplayedBitmap.HorizontalResolution, DisplayedBitmap.VerticalResolution)
         Dim CorData As BitmapData = OriginalImage.LockBits(New Rectangle(0, 0, OriginalImage.Width, OriginalImage.Height), ImageLockMode.ReadOnly, OriginalImage.PixelFormat) 'canal alfa só para processar a 32bppArgb
-        Dim Tmp As Integer = Nothing
+        Dim RightX As Integer = 0
         ' -1 until the first dark pixel is found, as 0 is a real left or top bound.
         Dim CorStart As Integer = -1
         Dim TopY As Integer = -1
@@ -1140,7 +1139,7 @@ Partial Public Class ImgEdit
                     End If
                     If incX < CorStart Then CorStart = incX
                     If TopY < 0 And TopY < incY Then TopY = incY
-                    If Tmp <= OriginalImage.Width And Tmp < incX Then Tmp = incX
+                    If RightX <= OriginalImage.Width And RightX < incX Then RightX = incX
                     If BottomY <= OriginalImage.Height And BottomY < incY Then BottomY = incY
                 End If
             Next incX
@@ -1151,12 +1150,12 @@ Partial Public Class ImgEdit
             OriginalImage.Dispose()
             Exit Sub
         End If
-        Dim x As Integer = 0
-        Dim y As Integer = 0
+        Dim CropWidth As Integer = 0
+        Dim CropHeight As Integer = 0
 
-        y = Tmp - CorStart + 1
-        x = BottomY - TopY + 1
-        Dim NewImage As New Bitmap(y, x)
+        CropWidth = RightX - CorStart + 1
+        CropHeight = BottomY - TopY + 1
+        Dim NewImage As New Bitmap(CropWidth, CropHeight)
         NewImage.SetResolution(DisplayedBitmap.HorizontalResolution, DisplayedBitmap.VerticalResolution)
         Dim graphic As Graphics = Graphics.FromImage(NewImage)
         graphic.DrawImage(OriginalImage, New Rectangle(0, 0, NewImage.Width, NewImage.Height), CorStart, TopY, NewImage.Width, NewImage.Height, GraphicsUnit.Pixel)
