@@ -301,6 +301,25 @@ Public Class clsImgManager
     End Function
 
     '''<summary>
+    ''' The TIFF encoder's compression parameter for a compression choice, or Nothing for a value
+    ''' outside CompressionEnum. The TIFF encoder has no JPEG scheme, and a JPG choice is converted
+    ''' to 1 bit per pixel like the CCITT ones, so it is written with CCITT4.
+    '''</summary>
+    Private Shared Function CompressionParameter(ByVal Compression As CompressionEnum) As EncoderParameter
+        Select Case Compression
+            Case CompressionEnum.CCITT4, CompressionEnum.JPG
+                Return New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
+            Case CompressionEnum.CCITT3
+                Return New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT3)
+            Case CompressionEnum.LZW
+                Return New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionLZW)
+            Case CompressionEnum.None
+                Return New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionNone)
+        End Select
+        Return Nothing
+    End Function
+
+    '''<summary>
     ''' Saves a multipage tif image
     '''</summary>
     Private Function SaveMultipageTiffFile(ByVal Filename As String, ByVal bmpImage As Bitmap, ByVal N_Pages As Integer, ByVal Compression As CompressionEnum) As Boolean
@@ -320,28 +339,7 @@ Public Class clsImgManager
         ' Slot 0 holds the compression and slot 1 the save flag, which changes for each stage of
         ' the multipage save.
         xParameters = New EncoderParameters(2)
-
-        If Compression = CompressionEnum.CCITT4 Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
-        End If
-
-        If Compression = CompressionEnum.CCITT3 Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT3)
-        End If
-
-        If Compression = CompressionEnum.LZW Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionLZW)
-        End If
-
-        If Compression = CompressionEnum.None Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionNone)
-        End If
-
-        ' The TIFF encoder has no JPEG scheme, and a JPG choice is converted to 1 bit per pixel
-        ' like the CCITT ones, so it is written with CCITT4.
-        If Compression = CompressionEnum.JPG Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
-        End If
+        xParameters.Param(0) = CompressionParameter(Compression)
 
         Dim ImagemPaginadaActual As Image
         Dim Resultado As Integer = -1
@@ -418,28 +416,7 @@ Public Class clsImgManager
             If myImageCodecInfo.MimeType = MIME_TIFF Then xCodecinfo = myImageCodecInfo
         Next myImageCodecInfo
         xParameters = New EncoderParameters(1)
-
-        If Compression = CompressionEnum.CCITT4 Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
-        End If
-
-        If Compression = CompressionEnum.CCITT3 Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT3)
-        End If
-
-        If Compression = CompressionEnum.LZW Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionLZW)
-        End If
-
-        If Compression = CompressionEnum.None Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionNone)
-        End If
-
-        ' The TIFF encoder has no JPEG scheme, and a JPG choice is converted to 1 bit per pixel
-        ' like the CCITT ones, so it is written with CCITT4.
-        If Compression = CompressionEnum.JPG Then
-            xParameters.Param(0) = New EncoderParameter(Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
-        End If
+        xParameters.Param(0) = CompressionParameter(Compression)
 
         Dim SingleTifImage As Image
         If Not Compression = CompressionEnum.LZW And Not Compression = CompressionEnum.None Then
