@@ -5,12 +5,8 @@ Imports Xunit
 
 Public Class ManagerTests
 
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "ImgDemoTests_" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly Pages3 As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "pages3.tif")
-
-    Public Sub New()
-        Directory.CreateDirectory(Folder)
-    End Sub
+    Private ReadOnly Folder As String = NewFolder()
+    Private ReadOnly Pages3 As String = TestData("pages3.tif")
 
     Private Shared Function DrawSample() As Bitmap
         Dim Sample As New Bitmap(21, 13, PixelFormat.Format24bppRgb)
